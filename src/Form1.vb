@@ -20,6 +20,7 @@ Public Class Form1
         FolderBrowserDialog1.ShowDialog()
         My.Settings.InOutFolderPass = FolderBrowserDialog1.SelectedPath
         My.Settings.Save()
+        InOutFolderPass.Text = My.Settings.InOutFolderPass
         file_pass_name = System.IO.Directory.GetFiles(My.Settings.InOutFolderPass)
         ' After a folder is chosen, the file at the current position is previewed.
         If CB画像表示.Checked = True AndAlso file_cnt < file_pass_name.Length Then
@@ -31,13 +32,14 @@ Public Class Form1
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' With no saved output folder, browsing starts at the input folder.
         If My.Settings.OutFolderPass = "" Then
-            FolderBrowserDialog1.SelectedPath = InOutFolderPass.Text
+            FolderBrowserDialog2.SelectedPath = InOutFolderPass.Text
         Else
-            FolderBrowserDialog1.SelectedPath = My.Settings.OutFolderPass
+            FolderBrowserDialog2.SelectedPath = My.Settings.OutFolderPass
         End If
-        FolderBrowserDialog1.ShowDialog()
-        My.Settings.OutFolderPass = FolderBrowserDialog1.SelectedPath
+        FolderBrowserDialog2.ShowDialog()
+        My.Settings.OutFolderPass = FolderBrowserDialog2.SelectedPath
         My.Settings.Save()
+        OutFolderPass.Text = My.Settings.OutFolderPass
         out_file_pass_name = System.IO.Directory.GetFiles(My.Settings.OutFolderPass)
     End Sub
 
