@@ -77,6 +77,52 @@ Public Class Form1Tests
     End Function
 
     <Fact>
+    Public Sub StartAppliesSavedChoicesAndDesktopDefaults()
+        PiccoPi.My.Settings.InOutFolderPass = ""
+        PiccoPi.My.Settings.OutFolderPass = ""
+        PiccoPi.My.Settings.移動コピー = "移動"
+        PiccoPi.My.Settings.ファイル名 = "撮影日に変更"
+        PiccoPi.My.Settings.CBフォルダ作成 = False
+        PiccoPi.My.Settings.CB画像表示 = False
+        form = New Form1
+        form.Show()
+        Dim desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
+        Assert.Matches("^PiccoPi \d", form.Text)
+        Assert.Equal(desktop, form.InOutFolderPass.Text)
+        Assert.Equal(desktop, form.OutFolderPass.Text)
+        Assert.True(form.RadioButton移動.Checked AndAlso Not form.RadioButtonコピー.Checked)
+        Assert.True(form.RadioButton撮影日に変更.Checked AndAlso Not form.RadioButtonそのまま.Checked)
+        Assert.False(form.CBフォルダ作成.Checked Or form.CB画像表示.Checked)
+    End Sub
+
+    <Fact>
+    Public Sub InputBrowseSavesShowsAndPreviewsTheFirstFile()
+        Dim picked As String = Directory.CreateDirectory(Path.Combine(root, "picked")).FullName
+        Dim first As String = Path.Combine(picked, "exif.jpg")
+        IO.File.Copy("exif.jpg", first)
+        Open(preview:=True)
+        onDialog = Sub() form.FolderBrowserDialog1.SelectedPath = picked
+        form.Button1.PerformClick()
+        PiccoPi.My.Settings.Reload()
+        Assert.Equal({"入力フォルダを選択"}, messages)
+        Assert.Equal(picked, PiccoPi.My.Settings.InOutFolderPass)
+        Assert.Equal(picked, form.InOutFolderPass.Text)
+        Assert.Equal(first, form.PictureBox1.ImageLocation)
+    End Sub
+
+    <Fact>
+    Public Sub OutputBrowseSavesAndShows()
+        Dim picked As String = Directory.CreateDirectory(Path.Combine(root, "picked")).FullName
+        Open()
+        onDialog = Sub() form.FolderBrowserDialog2.SelectedPath = picked
+        form.Button3.PerformClick()
+        PiccoPi.My.Settings.Reload()
+        Assert.Equal({"出力フォルダを選択"}, messages)
+        Assert.Equal(picked, PiccoPi.My.Settings.OutFolderPass)
+        Assert.Equal(picked, form.OutFolderPass.Text)
+    End Sub
+
+    <Fact>
     Public Sub CopySortsByCaptureOrLastWriteTimeAndSkipsEmptyAndDbFiles()
         Add("exif.jpg")
         Add("plain.jpg")
@@ -88,5 +134,132 @@ Public Class Form1Tests
         Assert.Equal({"コピーしました"}, messages)
         Assert.Equal({Path.Combine(exifDay, "exif.jpg"), Path.Combine(fileDay, "clip.MOV"), Path.Combine(fileDay, "plain.jpg")}, OutFiles())
         Assert.Equal(5, Directory.GetFiles(inDir).Length)
+    End Sub
+
+    <Fact>
+    Public Sub RenameUsesTheShotTimeAndKeepsTheExtension()
+        Add("exif.jpg")
+        Add("plain.jpg")
+        Add("clip.mov")
+        Open(name:="撮影日に変更")
+        Run()
+        Assert.Equal({Path.Combine(exifDay, "20190704123456.jpg"), Path.Combine(fileDay, "20210309080706.jpg"), Path.Combine(fileDay, "20210309080706.mov")}, OutFiles())
+    End Sub
+
+    <Theory>
+    <InlineData("そのまま", "clip.MOV", "exif.jpg", "plain.jpg")>
+    <InlineData("撮影日に変更", "20190704123456.jpg", "20210309080706.MOV", "20210309080706.jpg")>
+    Public Sub WithoutDateFoldersFilesGoStraightIntoTheOutputFolder(name As String, ParamArray expected As String())
+        Add("exif.jpg")
+        Add("plain.jpg")
+        Add("clip.MOV")
+        Open(name:=name, folders:=False)
+        Run()
+        Assert.Equal(expected.Select(Function(f) Path.Combine(outDir, f)), OutFiles())
+    End Sub
+
+    <Fact>
+    Public Sub MoveDeletesOnlyTheSourcesThatWereCopied()
+        Add("exif.jpg")
+        Add("clip.MOV")
+        Open(mode:="移動")
+        Run()
+        ' The second run meets an empty file and a .db file where the first one moved files.
+        Add("empty.jpg", "")
+        Add("Thumbs.db")
+        Run()
+        Assert.Equal({"移動しました", "移動しました"}, messages)
+        Assert.Equal({Path.Combine(exifDay, "exif.jpg"), Path.Combine(fileDay, "clip.MOV")}, OutFiles())
+        Assert.Equal({"Thumbs.db", "empty.jpg"}, Directory.GetFiles(inDir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+    End Sub
+
+    <Theory>
+    <InlineData("コピー")>
+    <InlineData("移動")>
+    Public Sub AnExistingTargetIsKeptAndReportedAndItsSourceStays(mode As String)
+        Add("exif.jpg")
+        Add("plain.jpg")
+        Add("clip.MOV", "old")
+        Open()
+        Run()
+        Add("clip.MOV", "new")
+        If mode = "移動" Then form.RadioButton移動.PerformClick()
+        messages.Clear()
+        Run()
+        Assert.Equal({mode & "しました", mode & "できないファイルがありました。入出力フォルダを確認してください。"}, messages)
+        Assert.Equal("old", IO.File.ReadAllText(Path.Combine(fileDay, "clip.MOV")))
+        Assert.Equal(3, Directory.GetFiles(inDir).Length)
+    End Sub
+
+    <Fact>
+    Public Sub EachChoiceIsSavedAtOnceAndRestoredAtTheNextStart()
+        Open(preview:=True)
+        Dim saved As Func(Of Action, String, Object) = Function(choose, name)
+                                                           choose()
+                                                           PiccoPi.My.Settings.Reload()
+                                                           Return PiccoPi.My.Settings(name)
+                                                       End Function
+        Assert.Equal("移動", saved(Sub() form.RadioButton移動.PerformClick(), "移動コピー"))
+        Assert.Equal("撮影日に変更", saved(Sub() form.RadioButton撮影日に変更.PerformClick(), "ファイル名"))
+        Assert.Equal(False, saved(Sub() form.CBフォルダ作成.Checked = False, "CBフォルダ作成"))
+        Assert.Equal(False, saved(Sub() form.CB画像表示.Checked = False, "CB画像表示"))
+        form.Dispose()
+        form = New Form1
+        form.Show()
+        Assert.True(form.RadioButton移動.Checked And form.RadioButton撮影日に変更.Checked)
+        Assert.False(form.CBフォルダ作成.Checked Or form.CB画像表示.Checked)
+        Assert.Equal("コピー", saved(Sub() form.RadioButtonコピー.PerformClick(), "移動コピー"))
+        Assert.Equal("そのまま", saved(Sub() form.RadioButtonそのまま.PerformClick(), "ファイル名"))
+    End Sub
+
+    <Fact>
+    Public Sub PreviewShowsEachImageAndTheBoxFollowsTheCheckBox()
+        Dim image As String = Add("exif.jpg")
+        Open(preview:=True)
+        Run()
+        Assert.Equal(image, form.PictureBox1.ImageLocation)
+        form.CB画像表示.Checked = False
+        Assert.False(form.PictureBox1.Visible)
+        form.CB画像表示.Checked = True
+        Assert.True(form.PictureBox1.Visible)
+    End Sub
+
+    ' F1 reaches a control as a help request (WM_HELP), which the help provider answers only where a string is set.
+    <Fact>
+    Public Sub F1ShowsTheHelpStringOfEachLabelBrowseAndModeControl()
+        Open()
+        Dim helped As New List(Of Control)
+        For Each control As Control In {form.Label1, form.Button1, form.Label2, form.Button3, form.RadioButtonコピー, form.RadioButton移動, form.Button2, form.Button終了}
+            AddHandler control.HelpRequested, Sub(s, e) If e.Handled Then helped.Add(control)
+            Dim f1 = Message.Create(control.Handle, &H53, IntPtr.Zero, IntPtr.Zero)
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {f1})
+        Next
+        Dim help = Function(control As Control) form.HelpProvider1.GetHelpString(control)
+        Assert.Equal({form.Label1, form.Button1, form.Label2, form.Button3, form.RadioButtonコピー, form.RadioButton移動}, helped)
+        Assert.Equal(help(form.Label1), help(form.Button1))
+        Assert.Equal(help(form.Label2), help(form.Button3))
+        Assert.Contains("コピーします", help(form.RadioButtonコピー))
+        Assert.Contains("移動します", help(form.RadioButton移動))
+    End Sub
+
+    ' The program starts through My.Application, which makes Form1 its main form and saves the
+    ' settings when it shuts down.
+    <Fact>
+    Public Sub ExitClosesTheProgramAndSavesTheSettings()
+        Dim closed As Boolean
+        Dim quit As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler quit.Tick, Sub()
+                                  quit.Stop()
+                                  Dim main As Form1 = Application.OpenForms.OfType(Of Form1).Single()
+                                  main.InOutFolderPass.Text = root
+                                  main.Button終了.PerformClick()
+                                  closed = main.IsDisposed
+                                  If Not closed Then main.Close()
+                              End Sub
+        PiccoPi.My.MyProject.Application.Run(New String() {})
+        quit.Dispose()
+        PiccoPi.My.Settings.Reload()
+        Assert.True(closed)
+        Assert.Equal(root, PiccoPi.My.Settings.InOutFolderPass)
     End Sub
 End Class
