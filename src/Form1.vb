@@ -4,8 +4,7 @@ Public Class Form1
     Public file_cnt As Integer = 0
     Public out_file_pass_name(10000) As String
     ''' <summary>
-    ''' This is indexed by the file's position in the listing, so it holds results for at most 10001
-    ''' files.
+    ''' This is indexed by the file's position in the listing, and is sized to the listing at each run.
     ''' </summary>
     Public copy_ok(10000) As String
     Public errflg As Boolean = False
@@ -96,6 +95,7 @@ Public Class Form1
         errflg = False
         ' Both folders are listed again at each run, so files added after browsing are included.
         file_pass_name = Directory.GetFiles(My.Settings.InOutFolderPass)
+        ReDim copy_ok(file_pass_name.Length - 1)
         out_file_pass_name = System.IO.Directory.GetFiles(My.Settings.OutFolderPass)
         ' Without preview, files are handled as fast as the timer allows. With preview, each file
         ' stays shown for about 50 ms.
@@ -182,7 +182,14 @@ Public Class Form1
                     PictureBox1.Update()
                 End If
 
-                Dim bmp As New System.Drawing.Bitmap(file_pass_name(file_cnt))
+                ' A file that is not an image (an .mp4, say) gets an empty Bitmap, which has no
+                ' capture tag, so its last write time is used.
+                Dim bmp As System.Drawing.Bitmap
+                Try
+                    bmp = New System.Drawing.Bitmap(file_pass_name(file_cnt))
+                Catch ex As Exception
+                    bmp = New System.Drawing.Bitmap(1, 1)
+                End Try
                 Dim retVal As String = ""
                 For Each p As System.Drawing.Imaging.PropertyItem In bmp.PropertyItems
                     '36867ならばデータがある

@@ -127,13 +127,14 @@ Public Class Form1Tests
         Add("exif.jpg")
         Add("plain.jpg")
         Add("clip.MOV")
+        Add("movie.mp4")
         Add("empty.jpg", "")
         Add("Thumbs.db")
         Open()
         Run()
         Assert.Equal({"コピーしました"}, messages)
-        Assert.Equal({Path.Combine(exifDay, "exif.jpg"), Path.Combine(fileDay, "clip.MOV"), Path.Combine(fileDay, "plain.jpg")}, OutFiles())
-        Assert.Equal(5, Directory.GetFiles(inDir).Length)
+        Assert.Equal({Path.Combine(exifDay, "exif.jpg"), Path.Combine(fileDay, "clip.MOV"), Path.Combine(fileDay, "movie.mp4"), Path.Combine(fileDay, "plain.jpg")}, OutFiles())
+        Assert.Equal(6, Directory.GetFiles(inDir).Length)
     End Sub
 
     <Fact>
