@@ -161,7 +161,6 @@ Public Class Form1
                 fileExt2 = "mov"
             ElseIf fileExt2 = ".db" Then
                 fileExt2 = ".db"
-                copy_ok(file_cnt) = ""
             End If
 
             Dim shot_day As String = ""
