@@ -50,8 +50,7 @@ Public Class Form1
         Me.HelpProvider1.SetHelpString(RadioButtonコピー, "入力フォルダから、出力フォルダ内にファイルをコピーします。出力フォルダ内に同一名称ファイルが存在した場合は、上書きしません。")
         Me.HelpProvider1.SetHelpString(RadioButton移動, "入力フォルダから、出力フォルダ内にファイルを移動します。出力フォルダ内に同一名称ファイルが存在した場合は、上書きも移動もしません。")
 
-        Dim appVersion1 As String = Application.ProductVersion
-        Me.Text = "PiccoPi " & appVersion1
+        Me.Text = "PiccoPi " & Application.ProductVersion
 
         If My.Settings.InOutFolderPass = "" Then
             My.Settings.InOutFolderPass = System.Environment.GetFolderPath(System.Environment.SpecialFolder.DesktopDirectory)
