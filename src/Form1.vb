@@ -162,8 +162,6 @@ Public Class Form1
                 fileExt2 = ".db"
             End If
 
-            Dim shot_day As String = ""
-
             Dim f As IO.FileInfo = New IO.FileInfo(file_pass_name(file_cnt))
             Dim size As Long = f.Length
             ' Empty files are skipped before any Bitmap is created from them, and their result is
