@@ -250,10 +250,10 @@ Public Class Form1
                     ' Padding each part to two digits keeps the 14-character YYYYMMDDHHMMSS
                     ' layout, so the Mid positions below match the EXIF path. For example, month 3
                     ' becomes "03".
-                    Dim d20 As String = dtr.Year & dtr.Month.ToString().PadLeft(2, "0") & dtr.Day.ToString().PadLeft(2, "0") & dtr.Hour.ToString().PadLeft(2, "0") & dtr.Minute.ToString().PadLeft(2, "0") & dtr.Second.ToString().PadLeft(2, "0")
-                    Dim shot_year As String = Mid(d20, 1, 4)
-                    Dim shot_year_month As String = Mid(d20, 1, 4) & Mid(d20, 5, 2)
-                    Dim shot_year_month_day As String = Mid(d20, 1, 4) & Mid(d20, 5, 2) & Mid(d20, 7, 2)
+                    Dim shot_day_org As String = dtr.Year & dtr.Month.ToString().PadLeft(2, "0") & dtr.Day.ToString().PadLeft(2, "0") & dtr.Hour.ToString().PadLeft(2, "0") & dtr.Minute.ToString().PadLeft(2, "0") & dtr.Second.ToString().PadLeft(2, "0")
+                    Dim shot_year As String = Mid(shot_day_org, 1, 4)
+                    Dim shot_year_month As String = Mid(shot_day_org, 1, 4) & Mid(shot_day_org, 5, 2)
+                    Dim shot_year_month_day As String = Mid(shot_day_org, 1, 4) & Mid(shot_day_org, 5, 2) & Mid(shot_day_org, 7, 2)
                     If CBフォルダ作成.Checked = True Then
                         IO.Directory.CreateDirectory(OutFolderPass.Text & "\" & shot_year)
                         IO.Directory.CreateDirectory(OutFolderPass.Text & "\" & shot_year & "\" & shot_year_month)
@@ -271,10 +271,10 @@ Public Class Form1
                         Else
                             Dim fileExt As String = Path.GetExtension(file_pass_name(file_cnt))
                             If CBフォルダ作成.Checked = True Then
-                                System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & shot_year & "\" & shot_year_month & "\" & shot_year_month_day & "\" & d20 & fileExt, False)
+                                System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & shot_year & "\" & shot_year_month & "\" & shot_year_month_day & "\" & shot_day_org & fileExt, False)
                                 copy_ok(file_cnt) = "ok"
                             Else
-                                System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & d20 & fileExt, False)
+                                System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & shot_day_org & fileExt, False)
                                 copy_ok(file_cnt) = "ok"
                             End If
                         End If
@@ -290,10 +290,10 @@ Public Class Form1
             ElseIf fileExt2 = "mov" Then
                 ' Videos are never opened as images, so they always use the last write time.
                 Dim dtr As DateTime = System.IO.File.GetLastWriteTime(file_pass_name(file_cnt))
-                Dim d20 As String = dtr.Year & dtr.Month.ToString().PadLeft(2, "0") & dtr.Day.ToString().PadLeft(2, "0") & dtr.Hour.ToString().PadLeft(2, "0") & dtr.Minute.ToString().PadLeft(2, "0") & dtr.Second.ToString().PadLeft(2, "0")
-                Dim shot_year As String = Mid(d20, 1, 4)
-                Dim shot_year_month As String = Mid(d20, 1, 4) & Mid(d20, 5, 2)
-                Dim shot_year_month_day As String = Mid(d20, 1, 4) & Mid(d20, 5, 2) & Mid(d20, 7, 2)
+                Dim shot_day_org As String = dtr.Year & dtr.Month.ToString().PadLeft(2, "0") & dtr.Day.ToString().PadLeft(2, "0") & dtr.Hour.ToString().PadLeft(2, "0") & dtr.Minute.ToString().PadLeft(2, "0") & dtr.Second.ToString().PadLeft(2, "0")
+                Dim shot_year As String = Mid(shot_day_org, 1, 4)
+                Dim shot_year_month As String = Mid(shot_day_org, 1, 4) & Mid(shot_day_org, 5, 2)
+                Dim shot_year_month_day As String = Mid(shot_day_org, 1, 4) & Mid(shot_day_org, 5, 2) & Mid(shot_day_org, 7, 2)
                 If CBフォルダ作成.Checked = True Then
                     IO.Directory.CreateDirectory(OutFolderPass.Text & "\" & shot_year)
                     IO.Directory.CreateDirectory(OutFolderPass.Text & "\" & shot_year & "\" & shot_year_month)
@@ -311,10 +311,10 @@ Public Class Form1
                     Else
                         Dim fileExt As String = Path.GetExtension(file_pass_name(file_cnt))
                         If CBフォルダ作成.Checked = True Then
-                            System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & shot_year & "\" & shot_year_month & "\" & shot_year_month_day & "\" & d20 & fileExt, False)
+                            System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & shot_year & "\" & shot_year_month & "\" & shot_year_month_day & "\" & shot_day_org & fileExt, False)
                             copy_ok(file_cnt) = "ok"
                         Else
-                            System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & d20 & fileExt, False)
+                            System.IO.File.Copy(file_pass_name(file_cnt), OutFolderPass.Text & "\" & shot_day_org & fileExt, False)
                             copy_ok(file_cnt) = "ok"
                         End If
                     End If
