@@ -1,7 +1,3 @@
-Option Strict On
-Option Explicit On
-
-
 Namespace My
 
     ' Makes Form1 the main form and saves My.Settings when the program shuts down.
